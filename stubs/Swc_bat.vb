@@ -60,7 +60,7 @@ Module SwcBat
         Dim pairs As New List(Of String())
         If command.Groups(3).Success Then
             ' With /WAA(**) the file name ends in ".W**", which stands for any two characters: every
-            ' match is moved and keeps its two characters, on the scale as "<RECORD>.W<xx>".
+            ' match is copied and keeps its two characters, on the scale as "<RECORD>.W<xx>".
             Dim fromFolder = If(sending, IO.Path.GetDirectoryName(file), scale)
             Dim fromName = If(sending, IO.Path.GetFileName(file), record & ".W**").Replace("**", "??")
             For Each found In IO.Directory.GetFiles(If(fromFolder = "", ".", fromFolder))
