@@ -1845,6 +1845,8 @@ ErrorMessage:   'Error Messages
         ' Any failing statement below is skipped and the next one runs, so a missing or locked log
         ' file never stops the run. The result still comes only from the com_err.log check at the
         ' end. This also covers Console.Clear, which throws when console output is redirected.
+        ' A log that cannot be opened leaves objReader Nothing, so each read loop tests
+        ' objReader?.EndOfStream: Nothing ends the loop, where a failing test would fall into it.
         On Error Resume Next
         Dim strprocdata As String = Nothing
         Console.Clear()
@@ -1858,7 +1860,7 @@ ErrorMessage:   'Error Messages
         If IO.File.Exists(CurDir() & "\swc_err.log") Then
             FileOpen(1, CurDir() & "\com_err.log", OpenMode.Append, OpenAccess.ReadWrite, OpenShare.Shared)
             Dim objReader As New IO.StreamReader(CurDir() & "\swc_err.log")
-            Do While objReader.EndOfStream <> True
+            Do While objReader?.EndOfStream <> True
                 strprocdata = objReader.ReadLine()
                 PrintLine(1, strprocdata)
             Loop
@@ -1885,7 +1887,7 @@ ErrorMessage:   'Error Messages
             strprocdata = ""
             PrintLine(2, strprocdata)
             Dim objReader As New IO.StreamReader(CurDir() & "\swc_bat.log")
-            Do While objReader.EndOfStream <> True
+            Do While objReader?.EndOfStream <> True
                 strprocdata = objReader.ReadLine()
                 PrintLine(2, strprocdata)
             Loop
@@ -1902,7 +1904,7 @@ ErrorMessage:   'Error Messages
             strprocdata = ""
             PrintLine(2, strprocdata)
             Dim objReader As New IO.StreamReader(CurDir() & "\swc_cmd.log")
-            Do While objReader.EndOfStream <> True
+            Do While objReader?.EndOfStream <> True
                 strprocdata = objReader.ReadLine()
                 PrintLine(2, strprocdata)
             Loop
@@ -1919,7 +1921,7 @@ ErrorMessage:   'Error Messages
             strprocdata = ""
             PrintLine(2, strprocdata)
             Dim objReader As New IO.StreamReader(CurDir() & "\swc_ftp.log")
-            Do While objReader.EndOfStream <> True
+            Do While objReader?.EndOfStream <> True
                 strprocdata = objReader.ReadLine()
                 PrintLine(2, strprocdata)
             Loop
@@ -1936,7 +1938,7 @@ ErrorMessage:   'Error Messages
             strprocdata = ""
             PrintLine(2, strprocdata)
             Dim objReader As New IO.StreamReader(CurDir() & "\swc_stat.log")
-            Do While objReader.EndOfStream <> True
+            Do While objReader?.EndOfStream <> True
                 strprocdata = objReader.ReadLine()
                 PrintLine(2, strprocdata)
             Loop
@@ -1953,7 +1955,7 @@ ErrorMessage:   'Error Messages
             strprocdata = ""
             PrintLine(2, strprocdata)
             Dim objReader As New IO.StreamReader(CurDir() & "\sxa_log.log")
-            Do While objReader.EndOfStream <> True
+            Do While objReader?.EndOfStream <> True
                 strprocdata = objReader.ReadLine()
                 PrintLine(2, strprocdata)
             Loop

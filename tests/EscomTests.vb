@@ -29,7 +29,9 @@ Public Class EscomTests
         Next
         start.Environment("MONO_IOMAP") = "all"
         Using run = Process.Start(start)
-            output = run.StandardOutput.ReadToEnd()
+            Dim reading = run.StandardOutput.ReadToEndAsync()
+            If Not run.WaitForExit(60000) Then run.Kill(True)
+            output = reading.Result
             run.WaitForExit()
             Return run.ExitCode
         End Using
@@ -75,6 +77,17 @@ Public Class EscomTests
         Assert.Contains("swc_bat.log", log)
         Assert.Contains("S PLSTO < .\Folder_Data\PLST", log)
         Assert.False(IO.File.Exists(Place("swc_bat.log")))
+    End Sub
+
+    <Fact>
+    Public Sub ALogThatCannotBeOpenedIsPassedOver()
+        IO.File.CreateSymbolicLink(Place("swc_cmd.log"), "missing")
+        Put("PLST", "plu")
+
+        Assert.Equal(0, Escom("/SS /int_COM1:9600 /PLST"))
+
+        AssertSucceeded()
+        Assert.EndsWith("swc_cmd.log" & vbCrLf & vbCrLf, IO.File.ReadAllText(Place("com_log.log")))
     End Sub
 
     <Fact>
