@@ -28,7 +28,6 @@ Module Module1
     ''' </summary>
     Sub Main()
         Dim strargs, strprocdata, lastchar As String
-        Dim strprocdata2 As String = Nothing
         Dim strerrormsg As String = Nothing
         Dim x, y As Integer
 
